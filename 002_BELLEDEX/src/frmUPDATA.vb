@@ -12,7 +12,7 @@ Public Class frmUPDATA
     Public TargetPGパス As String = GetDbItemRetValue("updata_header", "pg_path", "project = '" + EscapeSql(TargetPG名) + "'")
     Public TargetPG名INI As String = GetDbItemRetValue("updata_header", "pg_ini", "project = '" + EscapeSql(TargetPG名) + "'")
     Public 旧VER As String = GetIni(TargetPGパス + "\" + TargetPG名INI, "System Info", "Version")
-    Public 接続URL As String = "ftp://203.0.113.10/" + GetDbItemRetValue("updata_header", "address", "project = '" + EscapeSql(TargetPG名) + "'")
+    Public 接続URL As String = "ftp://" + GetServerNM(FTPSvrNM) + "/" + GetDbItemRetValue("updata_header", "address", "project = '" + EscapeSql(TargetPG名) + "'")
 
     Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 

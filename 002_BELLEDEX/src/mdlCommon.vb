@@ -53,6 +53,16 @@ Public Module mdlCommon
         Call WritePrivateProfileString(lsSection, lsKey, lsValue, lsName)
     End Sub
 
+    '-------------------------------------------------------------------------------
+    '　機能：サーバー名を本プログラムのINIファイルから読込む関数
+    '　引数：I lsDefault String　　INIファイルに無い場合のサーバー名
+    '　戻値：String 　サーバー名
+    '-------------------------------------------------------------------------------
+    Public Function GetServerNM(ByVal lsDefault As String) As String
+        GetServerNM = GetIni(AppPass & gsiniMYName, gsINISectionFTP, gsINIserverNM)
+        If GetServerNM = "" Then GetServerNM = lsDefault
+    End Function
+
     #End Region
 
     '-------------------------------------------------------------------------------
@@ -222,7 +232,7 @@ Public Module mdlCommon
 
         Call rs.Close()
         sSql = "Select" & vbCrLf                                        'SQL文を作成
-        sSql = sSql & "   Max(" & lsItemName & ") as MaxValue" & vbCrLf
+        sSql = sSql & "   Max(" & lsItemName & ") as `MaxValue`" & vbCrLf
         sSql = sSql & "From" & vbCrLf
         sSql = sSql & "   " & lsTableName & vbCrLf
         If lsWhereCondition <> "" Then sSql = sSql & "Where" & vbCrLf & "   " & lsWhereCondition & vbCrLf
@@ -249,7 +259,7 @@ Public Module mdlCommon
         GetDbItemMaxRetValue = ""
 
         sSql = "Select" & vbCrLf                                        'SQL文を作成
-        sSql = sSql & "   Max(" & lsItemName & ") as MaxValue" & vbCrLf
+        sSql = sSql & "   Max(" & lsItemName & ") as `MaxValue`" & vbCrLf
         sSql = sSql & "From" & vbCrLf
         sSql = sSql & "   " & lsTableName & vbCrLf
         If lsWhereCondition <> "" Then sSql = sSql & "Where" & vbCrLf & "   " & lsWhereCondition & vbCrLf

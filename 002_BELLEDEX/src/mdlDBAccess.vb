@@ -14,7 +14,7 @@ Friend Module mdlDBAccess
         ConnectDB = True                                               'Trueをリターン
 
         dbParam = String.Format("Server={0};User ID={1};Password={2};Initial Catalog={3};Convert Zero Datetime=true", _
-                                    strServerName, strUserID, strPassword, strDataBaseName)
+                                    GetServerNM(strServerName), strUserID, strPassword, strDataBaseName)
         If IsNothing(con) Then con = pdbCon                             'Nothingの時はpdbConをセット
         If Not IsNothing(con.dbCn) Then                                 'コネクション変数がNothingではない時
             If con.dbCn.State = ConnectionState.Open Then                'コネクション変数の状態がOpenの時
@@ -29,6 +29,18 @@ Friend Module mdlDBAccess
             Exit Function
         End Try
     End Function
+
+    '-------------------------------------------------------------------------------
+    '　機能：MySQLサーバー切断用の関数
+    '　引数：I con    ClsDbCon
+    '　戻値：無し
+    '-------------------------------------------------------------------------------
+    Friend Sub DisConnect(Optional ByRef con As ClsDbCon = Nothing)
+        If IsNothing(con) Then con = pdbCon                             'Nothingの時はpdbConをセット
+        If Not IsNothing(con.dbCn) Then                                 'コネクション変数がNothingではない時
+            con.dbCn.Close()                                            '切断
+        End If
+    End Sub
 
     '-------------------------------------------------------------------------------
     '　機能：トランザクション開始処理
