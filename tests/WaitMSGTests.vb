@@ -16,6 +16,5 @@ Public Class WaitMSGTests
         Assert.IsType(Of WaitMSG)(driver.Shown)
         Assert.DoesNotContain(Nothing, images)
         Assert.True(driver.Shown.IsDisposed)
-        Console.WriteLine("StartupPath=" & Application.StartupPath & " cwd=" & Environment.CurrentDirectory)
     End Sub
 End Class

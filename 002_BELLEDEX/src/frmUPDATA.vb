@@ -60,7 +60,7 @@ Public Class frmUPDATA
         GetData()
 
         If ChgvalEx(lbl現VER.Text, G_HENSUUTYPE.数字) >= ChgvalEx(lbl最新VER.Text, G_HENSUUTYPE.数字) Then
-            Me.Dispose()
+            Me.Close()
             StartProccess(TargetPG名, TargetPGパス, "0")
         End If
 
@@ -159,7 +159,7 @@ Public Class frmUPDATA
             If MsgBox(sLstText + " をダウンロードします。", MsgBoxStyle.OkCancel) = MsgBoxResult.Cancel Then
                 Exit Sub
             End If
-            If Not DownFtpFile(lblアドレス.Text + "/" + sLstText, "C:\Documents and Settings\user\デスクトップ\\" + sLstText) Then
+            If Not DownFtpFile(lblアドレス.Text + "/" + sLstText, "C:\Documents and Settings\user\デスクトップ\" + sLstText) Then
                 Exit Sub
             Else
                 MsgBox("完了しました。")
@@ -190,11 +190,11 @@ Public Class frmUPDATA
 
         lblMsg.Text = ""
 
-        Prbar.Minimum = 0
-        Prbar.Maximum = GetFileCount() + 1
-        Prbar.Value = 0
-
         Try
+
+            Prbar.Minimum = 0
+            Prbar.Maximum = GetFileCount() + 1
+            Prbar.Value = 0
 
             If Not System.IO.Directory.Exists(TargetPGパス) Then
                 System.IO.Directory.CreateDirectory(TargetPGパス)
@@ -224,7 +224,7 @@ Public Class frmUPDATA
                     ''フォルダが無いとき作成
 
                     If Not System.IO.Directory.Exists(TargetPGパス + "\" + sFolder) Then
-                        System.IO.Directory.CreateDirectory(TargetPGパス + "\" + sFolder)
+                        System.IO.Directory.CreateDirectory(System.IO.Path.Combine(TargetPGパス, sFolder))
                     End If
 
                     lstItem.Clear()
@@ -287,7 +287,7 @@ Public Class frmUPDATA
                 ''フォルダが無いとき作成
 
                 If Not System.IO.Directory.Exists(TargetPGパス + "\" + sFolder) Then
-                    System.IO.Directory.CreateDirectory(TargetPGパス + "\" + sFolder)
+                    System.IO.Directory.CreateDirectory(System.IO.Path.Combine(TargetPGパス, sFolder))
                 End If
 
                 lstItem.Clear()
