@@ -16,8 +16,7 @@ Module UpdaterRun
     Public Sub Prepare(Optional ByVal installed As String = "1.100", Optional ByVal server As String = "127.0.0.1")
         StopTarget()
         Environment.CurrentDirectory = Work
-        File.WriteAllText(Path.Combine(Application.StartupPath, "NewUpDataPG.ini"),
-                          "[TargetPG]" & vbCrLf & "project=UPDTARGET" & vbCrLf & "[DataFTPServer]" & vbCrLf & "ServerNM=" & server & vbCrLf)
+        WriteSettings(server)
         If Directory.Exists(Target) Then Directory.Delete(Target, True)
         If Directory.Exists(Desktop) Then Directory.Delete(Desktop, True)
         Directory.CreateDirectory(Target)
@@ -29,6 +28,11 @@ Module UpdaterRun
         If Not Environment.GetEnvironmentVariable("PATH").StartsWith(Target) Then
             Environment.SetEnvironmentVariable("PATH", Target & ":" & Environment.GetEnvironmentVariable("PATH"))
         End If
+    End Sub
+
+    Public Sub WriteSettings(Optional ByVal server As String = "127.0.0.1")
+        File.WriteAllText(Path.Combine(Application.StartupPath, "NewUpDataPG.ini"),
+                          "[TargetPG]" & vbCrLf & "project=UPDTARGET" & vbCrLf & "[DataFTPServer]" & vbCrLf & "ServerNM=" & server & vbCrLf)
     End Sub
 
     ''' <summary>
