@@ -9,6 +9,7 @@ Public Class CommonTests
         Assert.Equal(0, ChgvalEx(Nothing, G_HENSUUTYPE.数字))
         Assert.Equal(0, ChgvalEx(DBNull.Value, G_HENSUUTYPE.数字))
         Assert.Equal("", ChgvalEx(Nothing, G_HENSUUTYPE.文字))
+        Assert.Equal("", ChgvalEx(DBNull.Value, G_HENSUUTYPE.文字))
         Assert.Equal("12", ChgvalEx(12, G_HENSUUTYPE.文字))
     End Sub
 

@@ -64,6 +64,15 @@ Public Class DataAccessTests
         Assert.Equal("dates", GetDbItemRetValue("t_items", "name", "id = 10"))
         rs.Execute("update t_items set note = 'brown' where id = 10")
         Assert.Equal("brown", GetDbItemRetValue("t_items", "note", "id = 10"))
+        rs.OpenRecordSet("select * from t_items where id = 10")
+        rs.Delete()
+        rs.Update()
+        Assert.False(GetDbChkRecExist("t_items", "id = 10"))
+
+        ' A failing statement is shown, then reaches the caller.
+        Dim driver As New FormDriver
+        Dim ex As MySqlException = Assert.Throws(Of MySqlException)(Sub() driver.Run(Sub() rs.Execute("insert into t_items (id, name) values (1, 'again')")))
+        Assert.Equal({"BELLEDEX: " & ex.Message}, driver.Messages)
     End Sub
 
     <Fact>
@@ -101,6 +110,7 @@ Public Class DataAccessTests
         Assert.True(GetDbItemMax("t_items", "id", max))
         Assert.Equal("3", max)
         Assert.Equal("banana", GetDbItemMaxRetValue("t_items", "name", "id < 3"))
+        Assert.Equal("", GetDbItemMaxRetValue("t_items", "name", "id > 99"))
     End Sub
 
     <Fact>

@@ -13,10 +13,10 @@ Module UpdaterRun
     Public ReadOnly ErrLog As String = Path.Combine(Application.StartupPath, "ErrLog", Now.ToString("yyMMdd"), "ErrLog.log")
     Public Const PgName As String = "サンプル販売管理システム"
 
-    Public Sub Prepare(Optional ByVal installed As String = "1.100", Optional ByVal server As String = "127.0.0.1")
+    Public Sub Prepare(Optional ByVal installed As String = "1.100", Optional ByVal server As String = "127.0.0.1", Optional ByVal extra As String = "")
         StopTarget()
         Environment.CurrentDirectory = Work
-        WriteSettings(server)
+        WriteSettings(server, extra)
         If Directory.Exists(Target) Then Directory.Delete(Target, True)
         If Directory.Exists(Desktop) Then Directory.Delete(Desktop, True)
         Directory.CreateDirectory(Target)
@@ -30,9 +30,10 @@ Module UpdaterRun
         End If
     End Sub
 
-    Public Sub WriteSettings(Optional ByVal server As String = "127.0.0.1")
+    Public Sub WriteSettings(Optional ByVal server As String = "127.0.0.1", Optional ByVal extra As String = "")
         File.WriteAllText(Path.Combine(Application.StartupPath, "NewUpDataPG.ini"),
-                          "[TargetPG]" & vbCrLf & "project=UPDTARGET" & vbCrLf & "[DataFTPServer]" & vbCrLf & "ServerNM=" & server & vbCrLf)
+                          "[TargetPG]" & vbCrLf & "project=UPDTARGET" & vbCrLf & "[TargetPGNM]" & vbCrLf & "PGPASS=target" & vbCrLf &
+                          "[DataFTPServer]" & vbCrLf & "ServerNM=" & server & vbCrLf & extra)
     End Sub
 
     ''' <summary>

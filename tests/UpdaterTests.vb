@@ -44,53 +44,69 @@ Public Class UpdaterTests
 
     <Fact>
     Public Sub StartWithoutDatabaseSaysSoAndStartsTheTarget()
-        Prepare(server:="127.0.0.2")
-        DisConnect(Nothing)
-        Dim driver As FormDriver = RunUpdater()
-        Assert.Empty(driver.Errors)
-        Assert.Equal({"システムエラー: DB接続 エラー" & vbCrLf & "システム管理者に連絡してください。"}, driver.Messages)
-        Assert.Null(driver.Shown)
-        Assert.Equal("0", Starts(Work))
+        ' No server there, then a server that refuses the account that the settings give.
+        For Each settings As (server As String, account As String) In {("127.0.0.2", ""), ("127.0.0.1", "DBPassword=wrong" & vbCrLf)}
+            Prepare(server:=settings.server, extra:=settings.account)
+            DisConnect(Nothing)
+            Dim driver As FormDriver = RunUpdater()
+            Assert.Empty(driver.Errors)
+            Assert.Equal({"システムエラー: DB接続 エラー" & vbCrLf & "システム管理者に連絡してください。"}, driver.Messages)
+            Assert.Null(driver.Shown)
+            Assert.Equal("0", Starts(Target))
+        Next
     End Sub
 
     <Fact>
     Public Sub StartButtonDownloadsTheUpdateWritesTheVersionAndStartsTheTarget()
-        Dim f As frmUPDATA = Nothing
-        Dim driver As FormDriver = RunUpdater(
-            Sub(form)
-                f = form
-                FormDriver.Raise(f.cmd_IMGstart, "OnClick")
-            End Sub)
-        Assert.Empty(driver.Errors)
-        Assert.Equal({"BELLEDEX: 最新のアップデートが公開されています。" & vbCrLf & "アップデートを実行後、" & PgName & " を起動します。"}, driver.Messages)
-        For Each file As String In {"readme.txt", "print.cfg", Path.Combine("Data", "customer.csv"), Path.Combine("Data", "tax.csv")}
-            Assert.Equal(IO.File.ReadAllText(Path.Combine(FtpFolder, file)), IO.File.ReadAllText(Path.Combine(Target, file)))
+        ' Also when the list shows a subfolder: the whole update folder is downloaded all the same.
+        For Each intoFolder As Boolean In {False, True}
+            Prepare()
+            Dim f As frmUPDATA = Nothing
+            Dim driver As FormDriver = RunUpdater(
+                Sub(form)
+                    f = form
+                    If intoFolder Then
+                        f.lst一覧.SelectedItem = "Data <DIR>"
+                        FormDriver.Raise(f.lst一覧, "OnDoubleClick", EventArgs.Empty)
+                    End If
+                    FormDriver.Raise(f.cmd_IMGstart, "OnClick")
+                End Sub)
+            Assert.Empty(driver.Errors)
+            Assert.Equal({"BELLEDEX: 最新のアップデートが公開されています。" & vbCrLf & "アップデートを実行後、" & PgName & " を起動します。"}, driver.Messages)
+            For Each file As String In {"readme.txt", "print.cfg", Path.Combine("Data", "customer.csv"), Path.Combine("Data", "tax.csv")}
+                Assert.Equal(IO.File.ReadAllText(Path.Combine(FtpFolder, file)), IO.File.ReadAllText(Path.Combine(Target, file)))
+            Next
+            Assert.False(IO.File.Exists(Path.Combine(Target, "customer.csv")))
+            Assert.Equal(5, f.Prbar.Maximum)
+            Assert.Equal(f.Prbar.Maximum, f.Prbar.Value)
+            Assert.Equal("最新版のダウンロードが完了しました。", f.lblMsg.Text)
+            Assert.Equal("1.200", InstalledVersion())
+            Assert.Equal("0", Starts(Target))
+            Assert.True(f.IsDisposed)
         Next
-        Assert.Equal(5, f.Prbar.Maximum)
-        Assert.Equal(f.Prbar.Maximum, f.Prbar.Value)
-        Assert.Equal("最新版のダウンロードが完了しました。", f.lblMsg.Text)
-        Assert.Equal("1.200", InstalledVersion())
-        Assert.Equal("0", Starts(Target))
-        Assert.True(f.IsDisposed)
     End Sub
 
     <Fact>
     Public Sub FailedDownloadSaysSoAndKeepsTheWindow()
-        File.WriteAllText(Path.Combine(Target, "Data"), "a file where the update's folder belongs")
-        Dim stayed As Boolean
-        Dim driver As New FormDriver
-        RunUpdater(
-            Sub(f)
-                f.cmdスタート.PerformClick()
-                stayed = f.Visible
-                f.cmd終了.PerformClick()
-            End Sub, driver)
-        Assert.Empty(driver.Errors)
-        Assert.True(stayed)
-        Assert.StartsWith("例外発生: System.IO.IOException", driver.Messages(1))
-        Assert.Equal("システムエラー: アップデートに失敗しました。", driver.Messages(2))
-        Assert.Equal("1.100", InstalledVersion())
-        Assert.Equal("", Starts(Target))
+        ' A file where the update's folder belongs, then a folder where one of its files belongs.
+        For Each blocker As String In {"Data", "print.cfg"}
+            Prepare()
+            If blocker = "Data" Then File.WriteAllText(Path.Combine(Target, blocker), "") Else Directory.CreateDirectory(Path.Combine(Target, blocker))
+            Dim stayed As Boolean
+            Dim driver As New FormDriver
+            RunUpdater(
+                Sub(f)
+                    f.cmdスタート.PerformClick()
+                    stayed = f.Visible
+                    f.cmd終了.PerformClick()
+                End Sub, driver)
+            Assert.Empty(driver.Errors)
+            Assert.True(stayed)
+            Assert.Equal(blocker = "Data", driver.Messages(1).StartsWith("例外発生: System.IO.IOException"))
+            Assert.Equal("システムエラー: アップデートに失敗しました。", driver.Messages.Last())
+            Assert.Equal("1.100", InstalledVersion())
+            Assert.Equal("", Starts(Target))
+        Next
     End Sub
 
     <Fact>

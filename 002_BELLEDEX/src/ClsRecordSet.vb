@@ -47,10 +47,11 @@ Public Class ClsRecordSet
         RecCnt = dtTable.Rows.Count - 1
     End Sub
     ''' <summary>
-    ''' The cursor goes to the last remaining row, e.g. 3 rows, delete one, RecCnt = 1.
+    ''' Marks the row deleted, so that Update deletes it from the table; the cursor goes to the last
+    ''' row.
     ''' </summary>
     Public Sub Delete(Optional ByVal RecNo As Integer = 0)
-        dtTable.Rows.RemoveAt(RecNo)
+        dtTable.Rows(RecNo).Delete()
         RecCnt = dtTable.Rows.Count - 1
     End Sub
     ''' <summary>
@@ -63,11 +64,12 @@ Public Class ClsRecordSet
         Try
             Dim dbCmd As New MySqlCommand(sSql, dbcn)
             dbCmd.Transaction = dbTrn
+            dbCmd.CommandTimeout = iTimeout
             dbCmd.ExecuteNonQuery()
         Catch ex As Exception
             Msg = ex.Message
             MsgBox(Msg)
-            Stop
+            Throw
         End Try
     End Sub
 

@@ -192,6 +192,13 @@ Public Class frmUPDATA
 
         Try
 
+            ''一覧がサブフォルダを表示しているとき、アップデートフォルダの一覧に戻す
+            If lblアドレス.Text <> 接続URL Then
+                lst一覧.Items.Clear()
+                lst一覧.Items.AddRange(Getftpリスト(接続URL))
+                lblアドレス.Text = 接続URL
+            End If
+
             Prbar.Minimum = 0
             Prbar.Maximum = GetFileCount() + 1
             Prbar.Value = 0
@@ -211,7 +218,7 @@ Public Class frmUPDATA
                     lblMsg.Text = sStr + "をダウンロードしています....."
                     Me.Refresh()
 
-                    Call DownFtpFile(接続URL + "/" + sStr, TargetPGパス + "\" + sStr)
+                    If Not DownFtpFile(接続URL + "/" + sStr, TargetPGパス + "\" + sStr) Then Return False
 
                     iCount = iCount + 1
                     Prbar.Value = iCount
@@ -233,7 +240,7 @@ Public Class frmUPDATA
                     For Each sItem In lstItem
                         lblMsg.Text = sItem + "をダウンロードしています....."
                         Me.Refresh()
-                        Call DownFtpFile(sNewURL + "/" + sItem, TargetPGパス + "\" + sFolder + "\" + sItem)
+                        If Not DownFtpFile(sNewURL + "/" + sItem, TargetPGパス + "\" + sFolder + "\" + sItem) Then Return False
                         iCount = iCount + 1
                         Prbar.Value = iCount
                     Next

@@ -54,12 +54,13 @@ Public Module mdlCommon
     End Sub
 
     '-------------------------------------------------------------------------------
-    '　機能：サーバー名を本プログラムのINIファイルから読込む関数
-    '　引数：I lsDefault String　　INIファイルに無い場合のサーバー名
-    '　戻値：String 　サーバー名
+    '　機能：サーバー名（またはサーバーのアカウント）を本プログラムのINIファイルから読込む関数
+    '　引数：I lsDefault String　　INIファイルに無い場合の値
+    '　  I lsKey     String　　キー（既定はサーバー名）
+    '　戻値：String 　サーバー名（またはアカウント）
     '-------------------------------------------------------------------------------
-    Public Function GetServerNM(ByVal lsDefault As String) As String
-        GetServerNM = GetIni(AppPass & gsiniMYName, gsINISectionFTP, gsINIserverNM)
+    Public Function GetServerNM(ByVal lsDefault As String, Optional ByVal lsKey As String = gsINIserverNM) As String
+        GetServerNM = GetIni(AppPass & gsiniMYName, gsINISectionFTP, lsKey)
         If GetServerNM = "" Then GetServerNM = lsDefault
     End Function
 
@@ -77,7 +78,7 @@ Public Module mdlCommon
 
         Select Case litype
             Case G_HENSUUTYPE.文字
-                If IsNothing(lovalue) Then
+                If IsNothing(lovalue) Or IsDBNull(lovalue) Then
                     lovalret = ""
                 Else
                     lovalret = CStr(lovalue)

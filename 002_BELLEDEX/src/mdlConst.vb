@@ -31,6 +31,8 @@ Public Module mdlConst
     Public Const gsINIFileADD As String = "FileADD"
     Public Const gsINIServerID As String = "ServerID"
     Public Const gsINIServerPW As String = "ServerPW"
+    Public Const gsINIDBUserID As String = "DBUserID"
+    Public Const gsINIDBPassword As String = "DBPassword"
 
     Public Const gsINISectPG As String = "TargetPGNM"
     Public Const gsINIPGNM As String = "PGNM"

@@ -14,7 +14,7 @@ Friend Module mdlDBAccess
         ConnectDB = True                                               'Trueをリターン
 
         dbParam = String.Format("Server={0};User ID={1};Password={2};Initial Catalog={3};Convert Zero Datetime=true", _
-                                    GetServerNM(strServerName), strUserID, strPassword, strDataBaseName)
+                                    GetServerNM(strServerName), GetServerNM(strUserID, gsINIDBUserID), GetServerNM(strPassword, gsINIDBPassword), strDataBaseName)
         If IsNothing(con) Then con = pdbCon                             'Nothingの時はpdbConをセット
         If Not IsNothing(con.dbCn) Then                                 'コネクション変数がNothingではない時
             If con.dbCn.State = ConnectionState.Open Then                'コネクション変数の状態がOpenの時

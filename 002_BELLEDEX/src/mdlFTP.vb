@@ -4,7 +4,7 @@ Imports System.Text
 
 Public Module mdlFTP
     #Region "FTPFunc"
-    Private ftpCredential As New NetworkCredential("YOUR_FTP_USER", "YOUR_FTP_PASSWORD")
+    Private ftpCredential As New NetworkCredential(GetServerNM(FTPSvrID, gsINIServerID), GetServerNM(FTPSvrPW, gsINIServerPW))
     Public Function Getftpリスト(ByVal FTPurl As String) As String()
         ' --- FTP一覧取得用リクエスト作成 ---
         Dim Request = CType(System.Net.WebRequest.Create(FTPurl), FtpWebRequest)

@@ -17,7 +17,7 @@ Friend Module mdlMain
             DisConnect(Nothing)
 
             sProject = GetIni(AppPass & gsiniMYName, "TargetPG", "project")
-            ppath = GetDbItemRetValue("updata_header", "pg_path", "project = '" & sProject.Replace("\", "\\").Replace("'", "''") & "'")
+            ppath = GetIni(AppPass & gsiniMYName, gsINISectPG, gsINIPGPASS)
             StartProccess(sProject, ppath, CStr(0))
         Else
             frm = New frmUPDATA()   ' フォームを取得
