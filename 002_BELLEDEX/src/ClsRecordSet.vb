@@ -90,13 +90,10 @@ Public Class ClsRecordSet
     End Sub
     Default Public ReadOnly Property ExValue(ByVal FieldName As String) As Object
         Get
-            Dim v As Object = Nothing
             If IsNothing(dtTable.Rows(RecCnt)(FieldName)) Then
                 Return ""
             End If
-            Dim t As Type = dtTable.Rows(RecCnt)(FieldName).GetType.BaseType
-            v = ExchgNull(dtTable.Rows(RecCnt)(FieldName))
-            Return v
+            Return ExchgNull(dtTable.Rows(RecCnt)(FieldName))
         End Get
     End Property
 

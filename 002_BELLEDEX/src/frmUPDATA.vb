@@ -1,5 +1,3 @@
-Imports GrapeCity.Win.MultiRow
-
 Public Class frmUPDATA
 
     '標準Pass
@@ -25,10 +23,9 @@ Public Class frmUPDATA
         Dim rs As ClsRecordSet
         Dim strSQL As String = ""
         Dim osql As String
-        Dim udba As ClsDbCon = Nothing
 
         'Recordset生成
-        rs = New ClsRecordSet(udba)
+        rs = New ClsRecordSet()
 
         'dbよりアサインを抜き出す
         strSQL = "Select * " + vbCrLf
@@ -184,7 +181,6 @@ Public Class frmUPDATA
         Dim sItem As String
         Dim sFolder As String
         Dim sStr As String
-        Dim ret As Boolean
 
         Dim iCount As Integer = 0
 
@@ -323,16 +319,9 @@ Public Class frmUPDATA
         Dim DataCnt As Integer = 0
         Dim RecCnt As Integer
         Dim TextDefault_Height As Integer
-        Dim TotalWidth As Integer
-        Dim TotalHeight As Integer
-        Dim mr As GcMultiRow
 
-        Dim udba As ClsDbCon = Nothing
+        rs = New ClsRecordSet()
 
-        rs = New ClsRecordSet(udba)
-
-        TotalHeight = 0
-        TotalWidth = 0
         TextDefault_Height = 0
 
         'dbより抜き出し
@@ -357,20 +346,17 @@ Public Class frmUPDATA
             'データのカウントUP
             DataCnt = DataCnt + 1
 
-            mr = Me.GcMultiRow1
             'レコード追加
             Me.GcMultiRow1.Rows.Add()
 
             Call AutoHightCell(rs("updtext"), TextDefault_Height)
-            mr.Item(DataCnt - 1, "mrLblバージョン").Value = rs("version")
-            mr.Item(DataCnt - 1, "mrLbl更新日").Value = FormatDateTime(CDate(rs("upddate")), DateFormat.GeneralDate)
+            Me.GcMultiRow1.Item(DataCnt - 1, "mrLblバージョン").Value = rs("version")
+            Me.GcMultiRow1.Item(DataCnt - 1, "mrLbl更新日").Value = FormatDateTime(CDate(rs("upddate")), DateFormat.GeneralDate)
 
-            With mr.Item(DataCnt - 1, "mrLbl更新内容")
+            With Me.GcMultiRow1.Item(DataCnt - 1, "mrLbl更新内容")
                 .Value = rs("updtext")
                 .VerticalResize(TextDefault_Height)
             End With
-
-            mr = Nothing
 
             rs.MoveNext()
 

@@ -153,7 +153,7 @@ Public Module mdlCommon
     '-------------------------------------------------------------------------------
     Public Function GetDbChkRecExist(ByVal lsTableName As String, Optional ByVal lsWhereCondition As String = "") As Boolean
         Dim sSql As String = ""                                             '取得するSQL文
-        Dim rs As ClsRecordSet = New ClsRecordSet(DirectCast(Nothing, ClsDbCon))     'ClsRecordSetクラスのインスタンスを作成
+        Dim rs As ClsRecordSet = New ClsRecordSet()     'ClsRecordSetクラスのインスタンスを作成
         GetDbChkRecExist = False
 
         sSql = "Select *" & vbCrLf
@@ -180,7 +180,7 @@ Public Module mdlCommon
     '-------------------------------------------------------------------------------
     Public Function GetDbItemRetValue(ByVal lsTableName As String, ByVal lsItemName As String, Optional ByVal lsWhereCondition As String = "") As String
         Dim sSql As String = ""                                             '取得するSQL文
-        Dim rs As ClsRecordSet = New ClsRecordSet(DirectCast(Nothing, ClsDbCon))     'ClsRecordSetクラスのインスタンスを作成
+        Dim rs As ClsRecordSet = New ClsRecordSet()     'ClsRecordSetクラスのインスタンスを作成
         GetDbItemRetValue = ""
         Try
             sSql = "Select" & vbCrLf                                        'SQL文を作成
@@ -212,7 +212,7 @@ Public Module mdlCommon
     '-------------------------------------------------------------------------------
     Public Function GetDbItemMax(ByVal lsTableName As String, ByVal lsItemName As String, ByRef lsStr As String, Optional ByVal lsWhereCondition As String = "") As Boolean
         Dim sSql As String = ""                                             '取得するSQL文
-        Dim rs As ClsRecordSet = New ClsRecordSet(DirectCast(Nothing, ClsDbCon))     'ClsRecordSetクラスのインスタンスを作成
+        Dim rs As ClsRecordSet = New ClsRecordSet()     'ClsRecordSetクラスのインスタンスを作成
         GetDbItemMax = False
         lsStr = ""
 
@@ -256,7 +256,7 @@ Public Module mdlCommon
     '-------------------------------------------------------------------------------
     Public Function GetDbItemMaxRetValue(ByVal lsTableName As String, ByVal lsItemName As String, Optional ByVal lsWhereCondition As String = "") As String
         Dim sSql As String = ""                                             '取得するSQL文
-        Dim rs As ClsRecordSet = New ClsRecordSet(DirectCast(Nothing, ClsDbCon))     'ClsRecordSetクラスのインスタンスを作成
+        Dim rs As ClsRecordSet = New ClsRecordSet()     'ClsRecordSetクラスのインスタンスを作成
         GetDbItemMaxRetValue = ""
 
         sSql = "Select" & vbCrLf                                        'SQL文を作成
