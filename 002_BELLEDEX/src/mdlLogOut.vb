@@ -7,7 +7,7 @@ Public Module mdlLogOut
     '　戻値：無し
     '-------------------------------------------------------------------------------
     Public Sub Log書込(ByVal lsLogMsg As String)
-        Dim liFileNo As Long
+        Dim liFileNo As Integer
         Dim lsFileName As String
 
         '------
@@ -21,12 +21,12 @@ Public Module mdlLogOut
         liFileNo = FreeFile()
         Call chkFileDirectory(isOutFolderPath)
         If chkFileExists(isOutFolderPath & "\" & lsFileName) Then
-            Call FileOpen(CInt(liFileNo), isOutFolderPath & "\" & lsFileName, OpenMode.Append, OpenAccess.Write, OpenShare.LockReadWrite)
+            Call FileOpen(liFileNo, isOutFolderPath & "\" & lsFileName, OpenMode.Append, OpenAccess.Write, OpenShare.LockReadWrite)
         Else
-            Call FileOpen(CInt(liFileNo), isOutFolderPath & "\" & lsFileName, OpenMode.Output, OpenAccess.Write, OpenShare.LockReadWrite)
+            Call FileOpen(liFileNo, isOutFolderPath & "\" & lsFileName, OpenMode.Output, OpenAccess.Write, OpenShare.LockReadWrite)
         End If
-        Call PrintLine(CInt(liFileNo), Format(Now, "HH:mm:ss") & "  :  " & lsLogMsg)
-        Call FileClose(CInt(liFileNo))
+        Call PrintLine(liFileNo, Format(Now, "HH:mm:ss") & "  :  " & lsLogMsg)
+        Call FileClose(liFileNo)
     End Sub
 
     Public Sub chkFileDirectory(ByVal strPath As String)

@@ -18,7 +18,7 @@ Friend Module mdlMain
 
             sProject = GetIni(AppPass & gsiniMYName, "TargetPG", "project")
             ppath = GetIni(AppPass & gsiniMYName, gsINISectPG, gsINIPGPASS)
-            StartProccess(sProject, ppath, CStr(0))
+            StartProccess(sProject, ppath, "0")
         Else
             frm = New frmUPDATA()   ' フォームを取得
             With frm
