@@ -1,4 +1,3 @@
-Imports MySql.Data.MySqlClient
 ''' <summary>
 ''' Collects SQL parts and joins them in clause order; the arrays are 1-based and slot 0 stays
 ''' empty.
@@ -76,8 +75,6 @@ Public Class ClsSQL
         Next
         sSql += "from" & vbCrLf
         sSql += vbTab
-        For i = 1 To iiFrom - 1
-        Next
         sSql += isFrom(1) & vbCrLf
         For i = 2 To iiFrom
             sSql += vbTab & isFrom(i) & vbCrLf
@@ -117,8 +114,6 @@ Public Class ClsSQL
         Next
         sSql += "from" & vbCrLf
         sSql += vbTab
-        For i = 1 To iiFrom - 1
-        Next
         sSql += isFrom(1) & vbCrLf
         For i = 2 To iiFrom
             sSql += vbTab & isFrom(i) & vbCrLf
