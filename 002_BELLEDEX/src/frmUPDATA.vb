@@ -6,7 +6,7 @@ Public Class frmUPDATA
     '元URL
     Dim 元URL As String
 
-    Public TargetPG名 As String = GetIni(AppPass + "NewUpDataPG.ini", "TargetPG", "project")
+    Public TargetPG名 As String = GetIni(AppPass + gsiniMYName, "TargetPG", "project")
     Public TargetPGパス As String = GetDbItemRetValue("updata_header", "pg_path", "project = '" + EscapeSql(TargetPG名) + "'")
     Public TargetPG名INI As String = GetDbItemRetValue("updata_header", "pg_ini", "project = '" + EscapeSql(TargetPG名) + "'")
     Public 旧VER As String = GetIni(TargetPGパス + "\" + TargetPG名INI, "System Info", "Version")
