@@ -12,7 +12,7 @@ Public Class frmUPDATA
     Public 旧VER As String = GetIni(TargetPGパス + "\" + TargetPG名INI, "System Info", "Version")
     Public 接続URL As String = "ftp://" + GetServerNM(FTPSvrNM) + "/" + GetDbItemRetValue("updata_header", "address", "project = '" + EscapeSql(TargetPG名) + "'")
 
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmUPDATA_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         lblPG名.Text = ""
         lbl最新VER.Text = ""
@@ -106,35 +106,35 @@ Public Class frmUPDATA
         Me.Dispose()
     End Sub
 
-    Private Sub cmd_NMstart_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles cmd_IMGstart.MouseDown
+    Private Sub cmd_IMGstart_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles cmd_IMGstart.MouseDown
         cmd_IMGstart.Image = cmd_MDstart.Image
     End Sub
 
-    Private Sub cmd_NMstart_MouseHover(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmd_IMGstart.MouseHover
+    Private Sub cmd_IMGstart_MouseHover(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmd_IMGstart.MouseHover
         cmd_IMGstart.Image = cmd_MOstart.Image
     End Sub
 
-    Private Sub cmd_NMstart_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmd_IMGstart.MouseLeave
+    Private Sub cmd_IMGstart_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmd_IMGstart.MouseLeave
         cmd_IMGstart.Image = cmd_NMstart.Image
     End Sub
 
-    Private Sub cmd_NMstart_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles cmd_IMGstart.MouseUp
+    Private Sub cmd_IMGstart_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles cmd_IMGstart.MouseUp
         cmd_IMGstart.Image = cmd_NMstart.Image
     End Sub
 
-    Private Sub cmd_NMend_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles cmd_IMGend.MouseDown
+    Private Sub cmd_IMGend_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles cmd_IMGend.MouseDown
         cmd_IMGend.Image = cmd_MDend.Image
     End Sub
 
-    Private Sub cmd_NMend_MouseHover(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmd_IMGend.MouseHover
+    Private Sub cmd_IMGend_MouseHover(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmd_IMGend.MouseHover
         cmd_IMGend.Image = cmd_MOend.Image
     End Sub
 
-    Private Sub cmd_NMend_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmd_IMGend.MouseLeave
+    Private Sub cmd_IMGend_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmd_IMGend.MouseLeave
         cmd_IMGend.Image = cmd_NMend.Image
     End Sub
 
-    Private Sub cmd_NMend_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles cmd_IMGend.MouseUp
+    Private Sub cmd_IMGend_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles cmd_IMGend.MouseUp
         cmd_IMGend.Image = cmd_NMend.Image
     End Sub
 
